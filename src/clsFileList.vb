@@ -1,0 +1,225 @@
+Option Compare Text
+Option Explicit On
+Imports System.IO
+Imports System.Collections
+
+Public Class clsFileList
+
+    Public Enum Filter
+        All = 0
+        Word = 1
+        Excel = 2
+        Powerpoint = 4
+        Visio = 8
+        Project = 16
+        Office = 31
+        PDF = 32
+        Server = 64
+        Local = 128
+    End Enum
+
+    Private m_Files As Collection
+    Private m_FileName As String = "filelist.bin"
+    Private m_FlagSave As Boolean = False
+    Private m_FileExtensions As String = dlgJournal.m_Extensions
+
+    Public Property FlagSave() As Boolean
+        Get
+            Return m_FlagSave
+        End Get
+        Set(ByVal value As Boolean)
+            m_FlagSave = value
+        End Set
+    End Property
+
+    Public Sub New(ByVal szFileName As String)
+        Try
+            Dim objectStream As FileStream = New FileStream(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, szFileName), FileMode.Open)
+            Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            m_FileName = szFileName
+            m_Files = CType(binary.Deserialize(objectStream), Collection)
+            objectStream.Close()
+        Catch ex As Exception
+            m_FileName = szFileName
+            m_Files = New Collection
+        End Try
+    End Sub
+
+    Public Sub New()
+        m_FileName = "files.bin"
+        m_Files = New Collection
+    End Sub
+
+    Public Function GetFiles() As Boolean
+        m_Files.Add(CStr(Now), "Objekt")
+    End Function
+
+    Public Sub GetOpenFiles()
+        Try
+            m_Files.Clear()
+            Dim psi As New Process()
+            psi.StartInfo.FileName = System.Environment.SystemDirectory & "\openfiles.exe"
+            psi.StartInfo.Arguments = "/query /FO CSV /v"
+            psi.StartInfo.UseShellExecute = False
+            psi.StartInfo.CreateNoWindow = True
+            psi.StartInfo.RedirectStandardOutput = True
+            psi.StartInfo.StandardOutputEncoding = System.Text.Encoding.GetEncoding(850)
+            Try
+                psi.Start()
+                psi.PriorityClass = ProcessPriorityClass.BelowNormal
+                If psi.StandardOutput IsNot Nothing Then
+                    Dim strLine As String = String.Empty
+                    Dim Line As Object() = New Object(6) {}
+                    Dim dtStart As Object() = New Object(0) {}
+                    dtStart(0) = DateTime.Now
+                    Dim n As Integer
+                    Do
+                        strLine = psi.StandardOutput.ReadLine
+                        If strLine IsNot Nothing Then
+                            n = n + 1
+                            If n > 4 Then
+                                If strLine = "" Then Exit Do
+                                Line = strLine.Split(",")
+                                Dim szDatei As String
+                                Dim szExtension As String = Path.GetExtension(Line(4).ToString.Replace("""", ""))
+                                If Not szExtension = String.Empty Then
+                                    If m_FileExtensions.Contains("'" & szExtension & "'") Then
+                                        Try
+                                            szDatei = Line(4).split("""")(1)
+                                            Dim objFile As New clsFile(Line(0).split("""")(1),
+                                                                       Line(2).split("""")(1),
+                                                                       szDatei,
+                                                                       Line(3).split("""")(1),
+                                                                       Line(1).split("""")(1))
+                                            Try
+                                                Dim SzPos As Integer = InStrRev(objFile.Fullpath, ".")
+                                                Dim SzLen As Integer = Len(objFile.Fullpath)
+                                                If SzPos > 0 Then
+                                                    If SzLen - SzPos < 6 Then
+                                                        m_Files.Add(objFile, objFile.ProcId & "." & objFile.FileId)
+                                                    Else
+                                                        objFile = Nothing
+                                                    End If
+                                                Else
+                                                    objFile = Nothing
+                                                End If
+                                            Catch ex As Exception
+                                                Dim openFile As clsFile = CType(m_Files(szDatei), clsFile)
+                                            End Try
+                                        Catch ex As Exception
+                                            MsgBox(ex.ToString, MsgBoxStyle.Exclamation, "PrinoLio Outlook")
+                                        End Try
+                                    End If
+                                End If
+                            End If
+                        End If
+                    Loop While strLine IsNot Nothing
+                    psi.WaitForExit()
+                End If
+            Catch ex As Exception
+            Finally
+                psi.StandardOutput.Dispose()
+                psi.Close()
+            End Try
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Public Sub ShowListbox(ByVal lbOutput As ListBox, ByVal Flags As Filter)
+        Dim show As Boolean = False
+        For Each objValue As clsFile In m_Files
+            If Not objValue Is Nothing Then
+                show = False
+                Select Case Flags
+                    Case Filter.All
+                        show = True
+                    Case Filter.Server
+                        If Not Microsoft.VisualBasic.Left(objValue.Fullpath, 2) = "C:" Then show = True
+                    Case Filter.Local
+                        If Microsoft.VisualBasic.Left(objValue.Fullpath, 2) = "C:" Then show = True
+                    Case Filter.Office
+                        If m_FileExtensions.Contains("'" & objValue.Extension & "'") Then show = True
+                End Select
+                If show Then lbOutput.Items.Add(objValue.User & vbTab & objValue.Name)
+            End If
+        Next
+    End Sub
+
+    Public Function CompareAndUpdateList(ByRef List2 As clsFileList,
+                                         ByVal Flags As Filter) As Collection
+        Dim List3 As New Collection
+        Dim ht1 As New Hashtable
+        Dim ht2 As New Hashtable
+        Dim objFile As clsFile
+        Dim show As Boolean
+        For Each objFile In m_Files
+            ht1.Add(objFile.FileId & "." & objFile.ProcId, objFile)
+        Next
+        For Each objFile In List2.m_Files
+            ht2.Add(objFile.FileId & "." & objFile.ProcId, objFile)
+        Next
+        For Each entry As DictionaryEntry In ht1
+            Try
+                objFile = ht2(entry.Key)
+                If Not objFile Is Nothing Then
+                    entry.Value.OpenTime = objFile.OpenTime
+                Else
+                    objFile = entry.Value
+
+                    show = False
+                    Select Case Flags
+                        Case Filter.All
+                            show = True
+                        Case Filter.Server
+                            If Not Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" Then show = True
+                        Case Filter.Local
+                            If Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" Then show = True
+                        Case Filter.Office
+                            If m_FileExtensions.Contains("'" & objFile.Extension & "'") Then show = True
+                        Case Filter.Server Or Filter.Office
+                            If Not Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" And m_FileExtensions.Contains("'" & objFile.Extension & "'") Then show = True
+                    End Select
+                    If show Then List3.Add(objFile)
+                End If
+            Catch ex As Exception
+            End Try
+        Next
+        For Each entry As DictionaryEntry In ht2
+            Try
+                objFile = ht1(entry.Key)
+                If objFile Is Nothing Then
+                    objFile = entry.Value
+                    objFile.Status = clsFile.FileStatus.Closed
+
+                    show = False
+                    Select Case Flags
+                        Case Filter.All
+                            show = True
+                        Case Filter.Server
+                            If Not Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" Then show = True
+                        Case Filter.Local
+                            If Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" Then show = True
+                        Case Filter.Office
+                            If m_FileExtensions.Contains("'" & objFile.Extension & "'") Then show = True
+                        Case Filter.Server Or Filter.Office
+                            If Not Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" And m_FileExtensions.Contains("'" & objFile.Extension & "'") Then show = True
+                    End Select
+
+                    If show Then
+                        Try
+                            Dim myFileInfo As New FileInfo(objFile.Fullpath)
+                            If myFileInfo.LastWriteTime > objFile.OpenTime Then
+                                objFile.Status = objFile.Status Or clsFile.FileStatus.Changed
+                            End If
+                        Catch ex As Exception
+                        End Try
+                        List3.Add(entry.Value)
+                    End If
+                End If
+            Catch ex As Exception
+            End Try
+        Next
+        Return List3
+    End Function
+
+End Class
