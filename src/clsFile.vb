@@ -111,7 +111,7 @@ Public Class clsFile
 
 
     Public Sub New(ByVal nFile As Long, ByVal nProc As Long, ByVal szFile As String, ByVal szApp As String, ByVal szUser As String)
-        Me.Init(nProc, nFile, szFile, szApp, szUser)
+        Me.Init(nFile, nProc, szFile, szApp, szUser)
     End Sub
 
     ''' <summary>

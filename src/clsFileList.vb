@@ -50,6 +50,19 @@ Public Class clsFileList
         m_Files = New Collection
     End Sub
 
+    Protected Overrides Sub Finalize()
+        If m_FlagSave Then
+            Try
+                Dim objectStream As FileStream = New FileStream(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, m_FileName), FileMode.Create)
+                Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+                binary.Serialize(objectStream, m_Files)
+                objectStream.Close()
+            Catch ex As Exception
+            End Try
+        End If
+        MyBase.Finalize()
+    End Sub
+
     Public Function GetFiles() As Boolean
         m_Files.Add(CStr(Now), "Objekt")
     End Function
@@ -165,6 +178,7 @@ Public Class clsFileList
                     entry.Value.OpenTime = objFile.OpenTime
                 Else
                     objFile = entry.Value
+                    objFile.Status = clsFile.FileStatus.Opened
 
                     show = False
                     Select Case Flags

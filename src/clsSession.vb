@@ -13,6 +13,7 @@ Public Class clsSession
     End Sub
 
     Public Sub SaveInfo()
+        m_End = Now
         Try
             Dim objectStream As New FileStream(My.Application.Info.DirectoryPath & "\session.log", FileMode.Append)
             Dim streamwriter As New StreamWriter(objectStream)

@@ -100,6 +100,7 @@ Public Class dlgJournal
 
     ' Stored in minutes, e.g. the default 5 gives 5 * 60 * 1000 = 300000 ms.
     m_Interval = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Interval", "5")) * 60 * 1000
+    timerTrigger.Interval = m_Interval
     m_Inbox = CBool(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Outlook Inbox", CStr(False)))
     m_Sent = CBool(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Outlook Sent Mails", CStr(False)))
     m_DaysBack = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Outlook days back", "14"))
@@ -195,11 +196,11 @@ Public Class dlgJournal
 
       aLastChanges = oFileList.CompareAndUpdateList(aFileListCheck, clsFileList.Filter.All)
 
-      ' Only entries whose status has the clsOpen bit create journal entries; closed files are
+      ' Only entries whose status has the Opened bit create journal entries; closed files are
       ' just listed.
       For Each oFile As clsFile In aLastChanges
-        lbFiles.Items.Add(CType(oFile.Status, String) & vbTab & IIf(oFile.Status And clsFile.FileStatus.clsOpen, "Opened", "Closed") & vbTab & oFile.Name)
-        If oFile.Status And clsFile.FileStatus.clsOpen Then
+        lbFiles.Items.Add(CType(oFile.Status, String) & vbTab & IIf(oFile.Status And clsFile.FileStatus.Opened, "Opened", "Closed") & vbTab & oFile.Name)
+        If oFile.Status And clsFile.FileStatus.Opened Then
           oFile.CreateJournalEntry(olApp)
         End If
       Next
@@ -222,6 +223,17 @@ Public Class dlgJournal
 
   End Sub
 
+
+  ''' <summary>
+  ''' Attaches to a running Outlook first and starts a new instance only if none is found.
+  ''' </summary>
+  Private Function GetOutlookObject() As Microsoft.Office.Interop.Outlook.Application
+    Try
+      Return System.Runtime.InteropServices.Marshal.GetActiveObject("Outlook.Application")
+    Catch ex As Exception
+      Return CreateObject("Outlook.Application", "localhost")
+    End Try
+  End Function
 
   Private Sub notifyIcon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles notifyIconIdle.Click
 
@@ -260,6 +272,7 @@ Public Class dlgJournal
     Catch ex As Exception
 
     End Try
+    m_Session.SaveInfo()
   End Sub
 
   ''' <summary>
@@ -396,7 +409,7 @@ Public Class dlgJournal
     ' Entries starting at the sent minute or the following minute count as candidates, since "g"
     ' format drops the seconds.
     sRestrict = "[Start] = " & Chr(34) & Format(thisMessage.SentOn, "g") & Chr(34) & _
-            "OR [Start] = " & Chr(34) & Format(thisMessage.SentOn.AddMinutes(1), "g") & Chr(34)
+            " OR [Start] = " & Chr(34) & Format(thisMessage.SentOn.AddMinutes(1), "g") & Chr(34)
     Dim oRestrictedItems As Outlook.Items
 
     Dim oJournalItem As Microsoft.Office.Interop.Outlook.JournalItem
