@@ -37,8 +37,11 @@ Public Class clsFileList
             Dim objectStream As FileStream = New FileStream(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, szFileName), FileMode.Open)
             Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
             m_FileName = szFileName
-            m_Files = CType(binary.Deserialize(objectStream), Collection)
-            objectStream.Close()
+            Try
+                m_Files = CType(binary.Deserialize(objectStream), Collection)
+            Finally
+                objectStream.Close()
+            End Try
         Catch ex As Exception
             m_FileName = szFileName
             m_Files = New Collection
@@ -92,7 +95,8 @@ Public Class clsFileList
                             n = n + 1
                             If n > 4 Then
                                 If strLine = "" Then Exit Do
-                                Line = strLine.Split(",")
+                                ' Commas inside a quoted field, as in a path, don't split it.
+                                Line = Text.RegularExpressions.Regex.Split(strLine, ",(?=(?:[^""]*""[^""]*"")*[^""]*$)")
                                 Dim szDatei As String
                                 Dim szExtension As String = Path.GetExtension(Line(4).ToString.Replace("""", ""))
                                 If Not szExtension = String.Empty Then
@@ -117,7 +121,7 @@ Public Class clsFileList
                                                     objFile = Nothing
                                                 End If
                                             Catch ex As Exception
-                                                Dim openFile As clsFile = CType(m_Files(szDatei), clsFile)
+                                                Dim openFile As clsFile = CType(m_Files(objFile.ProcId & "." & objFile.FileId), clsFile)
                                             End Try
                                         Catch ex As Exception
                                             MsgBox(ex.ToString, MsgBoxStyle.Exclamation, "PrinoLio Outlook")

@@ -17,10 +17,13 @@ Public Class clsSession
         Try
             Dim objectStream As New FileStream(My.Application.Info.DirectoryPath & "\session.log", FileMode.Append)
             Dim streamwriter As New StreamWriter(objectStream)
-            streamwriter.WriteLine("""" & m_User & """" & ";" & m_Start & ";" & m_End)
-            streamwriter.Flush()
-            streamwriter.Dispose()
-            objectStream.Dispose()
+            Try
+                streamwriter.WriteLine("""" & m_User & """" & ";" & m_Start & ";" & m_End)
+                streamwriter.Flush()
+            Finally
+                streamwriter.Dispose()
+                objectStream.Dispose()
+            End Try
         Catch ex As Exception
         End Try
     End Sub

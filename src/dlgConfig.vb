@@ -35,7 +35,9 @@ Public Class dlgConfig
 
     Private Sub dlgConfig_Shown(sender As Object, e As EventArgs) Handles MyBase.Shown
 
-        ' Booleans are stored as the text True or False; a missing value defaults to checked.
+        ' Booleans are stored as the text True or False; a missing value defaults to checked. GetValue
+        ' gives a default only where the key exists, so the key is made first.
+        Registry.CurrentUser.CreateSubKey("Software\PelriNex\PrinoLio").Close()
         cbxWord.Checked = Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Microsoft Word", CStr(True))
         cbxAccess.Checked = Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Microsoft Access", CStr(True))
         cbxExcel.Checked = Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Microsoft Excel", CStr(True))

@@ -63,7 +63,9 @@ Public Class dlgJournal
   Public Sub ReadRegistryValues()
 
     m_Extensions = String.Empty
-    ' A missing value falls back to True, so each Office type is tracked unless switched off.
+    ' GetValue gives the default for a missing value only where the key exists, so the key is made
+    ' first. A missing value falls back to True, so each Office type is tracked unless switched off.
+    Registry.CurrentUser.CreateSubKey("Software\PelriNex\PrinoLio").Close()
     If Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Microsoft Word", CStr(True)) = True Then
       m_Extensions &= "'.doc','.docx','.docm',"
     End If
@@ -105,15 +107,17 @@ Public Class dlgJournal
     m_Sent = CBool(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Outlook Sent Mails", CStr(False)))
     m_DaysBack = CInt(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Outlook days back", "14"))
 
-    ' Since last start
+    ' Since last start; only the first call, at load, reads the previous run's values.
+    Dim bFirst As Boolean = (m_LastStart = Nothing)
     m_LastStart = CDate(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "StartLog", Now))
     ' Last time abnormal termination
     m_LastEnd = CDate(Registry.GetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "EndLog", Now))
 
     Dim sFile As String = Nothing
-    ' StartLog later than EndLog means the previous run never recorded a normal end, so every
-    ' top-level file in this application's per-user data folder is deleted.
-    If m_LastStart > m_LastEnd Then
+    ' StartLog later than EndLog at load means the previous run never recorded a normal end, so
+    ' every top-level file in this application's per-user data folder is deleted. After Ok in the
+    ' configuration, StartLog is this run's own, and the check is skipped.
+    If bFirst And m_LastStart > m_LastEnd Then
       Dim AppDataPath As String = Microsoft.VisualBasic.FileIO.SpecialDirectories.CurrentUserApplicationData
       For Each sFile In Directory.GetFiles(AppDataPath, "*.*", SearchOption.TopDirectoryOnly)
         File.Delete(sFile)
@@ -180,8 +184,8 @@ Public Class dlgJournal
       Dim aFileListCheck As New clsFileList("files.bin")
       Dim aLastChanges As Collection
 
-      ' The timer is off for the whole pass so ticks cannot overlap it. It is turned back on only
-      ' on success, and after an exception periodic checks stop.
+      ' The timer is off for the whole pass so ticks cannot overlap it. It is turned back on at the
+      ' end, after an exception once its message is closed.
       timerTrigger.Enabled = False
       notifyIconIdle.Visible = False
       NotifyIconWorking.Visible = True
@@ -210,14 +214,13 @@ Public Class dlgJournal
       oFileList = Nothing
       GC.Collect()
 
-      timerTrigger.Enabled = True
-      NotifyIconWorking.Visible = False
-      notifyIconIdle.Visible = True
-
     Catch ex As Exception
       timerTrigger.Enabled = False
       MsgBox(ex.Message, , "PelriNex Message")
     Finally
+      timerTrigger.Enabled = True
+      NotifyIconWorking.Visible = False
+      notifyIconIdle.Visible = True
       olApp = Nothing
     End Try
 
@@ -316,7 +319,7 @@ Public Class dlgJournal
     Try
       CreateMailItemJournalEntries()
     Catch ex As Exception
-
+      MsgBox(ex.Message, , "PelriNex Message")
     End Try
   End Sub
 
@@ -402,8 +405,9 @@ Public Class dlgJournal
     Dim oNewContact As Microsoft.Office.Interop.Outlook.ContactItem
     oTempContacts = myOlApp.Session.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderContacts).Items
 
-    ' Find returns Nothing when no contact has this address, and then no link is added.
-    oNewContact = CType(oTempContacts.Find("[Email1Address] = '" & thisMessage.Sender.Address & "'"), Microsoft.Office.Interop.Outlook.ContactItem)
+    ' Find returns Nothing when no contact has this address, and then no link is added; nor is one
+    ' for a mail without a sender. An apostrophe in the address is doubled inside the quotes.
+    If Not thisMessage.Sender Is Nothing Then oNewContact = CType(oTempContacts.Find("[Email1Address] = '" & Replace(thisMessage.Sender.Address, "'", "''") & "'"), Microsoft.Office.Interop.Outlook.ContactItem)
 
     Dim sRestrict As String
     ' Entries starting at the sent minute or the following minute count as candidates, since "g"

@@ -14,6 +14,9 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub ConfigurationShowsTheSettingsAndOkStoresThemForTheMainForm()
+        ' The last run ended normally, and this one is running: Ok keeps the saved list.
+        Registry.SetValue(Key, "StartLog", Now.AddHours(-2))
+        Registry.SetValue(Key, "EndLog", Now.AddHours(-1))
         ShowMain()
         Dim sTabs As String() = Nothing
         Dim bWord As Boolean
@@ -35,6 +38,7 @@ Public Class ConfigTests
         Assert.DoesNotContain("'.doc'", Main.m_Extensions)
         Assert.Contains("'.txt'", Main.m_Extensions)
         Assert.Equal(10 * 60 * 1000, Main.timerTrigger.Interval)
+        Assert.True(File.Exists(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, "files.bin")))
 
         ' A new dialog, as after a restart, shows what is stored.
         Global.PelriNex.My.MyProject.Forms.dlgConfig = Nothing
@@ -106,6 +110,10 @@ Public Class ConfigTests
         Store("Inbox", "old", "Subject: Old news", "SenderName: Alice", "SenderAddress: alice@example.org", "SentOn: " & Now.AddDays(-30).ToString("yyyy-MM-dd HH:mm"))
         Store("SentMail", "reply", "Subject: Re: Hello", "SenderName: Me", "SenderAddress: me@example.org", "SentOn: " & Now.AddDays(-1).ToString("yyyy-MM-dd HH:mm"))
         Store("Contacts", "alice", "FullName: Alice Example", "Email1Address: alice@example.org")
+        ' An apostrophe in the address, and a mail without a sender, journal like the others.
+        Store("Inbox", "quote", "Subject: Quote", "SenderName: Bob", "SenderAddress: o'brien@example.org", "SentOn: " & sReceived)
+        Store("Inbox", "draft", "Subject: Draft", "SenderName: Carol", "SentOn: " & sReceived)
+        Store("Contacts", "bob", "FullName: Bob O'Brien", "Email1Address: o'brien@example.org")
         Registry.SetValue(Key, "Outlook Inbox", False)
         Registry.SetValue(Key, "Outlook Sent Mails", False)
         Main.ReadRegistryValues()
@@ -118,7 +126,9 @@ Public Class ConfigTests
         Main.CreateMailItemJournalEntries()
         Main.CreateMailItemJournalEntries()
         Dim sEntries As String() = Journal()
-        Assert.Equal(2, sEntries.Length)
+        Assert.Equal(4, sEntries.Length)
+        Assert.Contains("Link: Bob O'Brien", sEntries.Single(Function(s) s.Contains("Subject: [in] Quote (Bob [uje])")))
+        Assert.DoesNotContain("Link:", sEntries.Single(Function(s) s.Contains("Subject: [in] Draft (Carol [uje])")))
         Dim sIn As String = sEntries.Single(Function(s) s.Contains("Subject: [in] Hello (Alice [uje])"))
         For Each sLine As String In {"Type: E-mail Message", "Start: " & sReceived, "End: " & sReceived, "Categories: Work", "Attachment: Hello", "Link: Alice Example"}
             Assert.Contains(sLine, sIn)

@@ -122,6 +122,8 @@ Public Class JournalTests
         Registry.SetValue(Key, "EndLog", Now)
         Main.ReadRegistryValues()
         Assert.True(File.Exists(sList))
+        ' A restart after an abnormal end.
+        Global.PelriNex.My.MyProject.Forms.dlgJournal = Nothing
         Registry.SetValue(Key, "EndLog", Now.AddHours(-2))
         Main.ReadRegistryValues()
         Assert.False(File.Exists(sList))

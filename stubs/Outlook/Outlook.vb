@@ -125,11 +125,11 @@ Namespace Microsoft.Office.Interop.Outlook
         End Function
 
         ' A filter is conditions "[Name] = value" or "[Name] > value", the value in double or
-        ' single quotes, joined by OR.
+        ' single quotes (an apostrophe in them doubled), joined by OR.
         Private Shared Function Parse(Filter As String) As List(Of Match)
             Dim oConditions As New List(Of Match)
             For Each sCondition As String In Regex.Split(Filter, "\s+OR\s+", RegexOptions.IgnoreCase)
-                Dim oMatch As Match = Regex.Match(sCondition, "^\s*\[(\w+)\]\s*([=>])\s*(?:""([^""]*)""|'([^']*)')\s*$")
+                Dim oMatch As Match = Regex.Match(sCondition, "^\s*\[(\w+)\]\s*([=>])\s*(?:""([^""]*)""|'((?:[^']|'')*)')\s*$")
                 If Not oMatch.Success Then Throw New ArgumentException("Cannot parse the condition: " & sCondition)
                 oConditions.Add(oMatch)
             Next
@@ -140,7 +140,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Private Shared Function Matches(oItem As OutlookItem, oConditions As List(Of Match)) As Boolean
             For Each oMatch As Match In oConditions
                 Dim sField As String = oItem.Field(oMatch.Groups(1).Value)
-                Dim sValue As String = oMatch.Groups(3).Value & oMatch.Groups(4).Value
+                Dim sValue As String = oMatch.Groups(3).Value & oMatch.Groups(4).Value.Replace("''", "'")
                 If sField Is Nothing Then Continue For
                 Dim dField, dValue As Date
                 Dim nCompare As Integer
@@ -333,7 +333,8 @@ Namespace Microsoft.Office.Interop.Outlook
 
         Public ReadOnly Property Sender As AddressEntry
             Get
-                Return New AddressEntry(Field("SenderAddress"))
+                ' A mail with no SenderAddress line has no sender.
+                Return If(Field("SenderAddress") Is Nothing, Nothing, New AddressEntry(Field("SenderAddress")))
             End Get
         End Property
 
