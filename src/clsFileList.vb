@@ -58,8 +58,11 @@ Public Class clsFileList
             Try
                 Dim objectStream As FileStream = New FileStream(Path.Combine(FileIO.SpecialDirectories.CurrentUserApplicationData, m_FileName), FileMode.Create)
                 Dim binary As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                binary.Serialize(objectStream, m_Files)
-                objectStream.Close()
+                Try
+                    binary.Serialize(objectStream, m_Files)
+                Finally
+                    objectStream.Close()
+                End Try
             Catch ex As Exception
             End Try
         End If
