@@ -7,11 +7,11 @@ Imports Microsoft.Win32
 ''' </summary>
 Public Class dlgConfig
 
-    Private Sub numMinutes_ValueChanged(sender As Object, e As EventArgs) Handles numInterval.ValueChanged
+    Private Sub numInterval_ValueChanged(sender As Object, e As EventArgs) Handles numInterval.ValueChanged
 
     End Sub
 
-    Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(sender As Object, e As EventArgs) Handles btnOk.Click
 
         ' Settings are written only on Ok, so Cancel leaves the registry unchanged.
         Registry.SetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "Microsoft Word", cbxWord.Checked)
@@ -29,7 +29,7 @@ Public Class dlgConfig
 
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+    Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
 
     End Sub
 

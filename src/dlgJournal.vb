@@ -238,7 +238,7 @@ Public Class dlgJournal
     End Try
   End Function
 
-  Private Sub notifyIcon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles notifyIconIdle.Click
+  Private Sub notifyIconIdle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles notifyIconIdle.Click
 
     Me.Visible = True
     Me.WindowState = FormWindowState.Normal
@@ -249,7 +249,7 @@ Public Class dlgJournal
   ''' <summary>
   ''' The form lives in the tray, so losing focus only hides it.
   ''' </summary>
-  Private Sub dlgTest_Deactivate(sender As Object, e As System.EventArgs) Handles Me.Deactivate
+  Private Sub dlgJournal_Deactivate(sender As Object, e As System.EventArgs) Handles Me.Deactivate
     Me.Visible = False
   End Sub
 
@@ -261,7 +261,7 @@ Public Class dlgJournal
   ''' EndLog is written on both closing and closed. Either write alone is enough to mark a normal
   ''' end, and registry errors are ignored.
   ''' </summary>
-  Private Sub dlgMain_Closing(sender As Object, e As System.EventArgs) Handles Me.Closing
+  Private Sub dlgJournal_Closing(sender As Object, e As System.EventArgs) Handles Me.Closing
     Try
       Registry.SetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "EndLog", Now)
     Catch ex As Exception
@@ -269,7 +269,7 @@ Public Class dlgJournal
     End Try
   End Sub
 
-  Private Sub dlgMain_Disposed(sender As Object, e As System.EventArgs) Handles Me.FormClosed
+  Private Sub dlgJournal_FormClosed(sender As Object, e As System.EventArgs) Handles Me.FormClosed
     Try
       Registry.SetValue("HKEY_CURRENT_USER\Software\PelriNex\PrinoLio", "EndLog", Now)
     Catch ex As Exception
