@@ -76,24 +76,22 @@ Public Class clsFileList
     Public Sub GetOpenFiles()
         Try
             m_Files.Clear()
-            Dim psi As New Process()
-            psi.StartInfo.FileName = System.Environment.SystemDirectory & "\openfiles.exe"
-            psi.StartInfo.Arguments = "/query /FO CSV /v"
-            psi.StartInfo.UseShellExecute = False
-            psi.StartInfo.CreateNoWindow = True
-            psi.StartInfo.RedirectStandardOutput = True
-            psi.StartInfo.StandardOutputEncoding = System.Text.Encoding.GetEncoding(850)
+            Dim objProcess As New Process()
+            objProcess.StartInfo.FileName = System.Environment.SystemDirectory & "\openfiles.exe"
+            objProcess.StartInfo.Arguments = "/query /FO CSV /v"
+            objProcess.StartInfo.UseShellExecute = False
+            objProcess.StartInfo.CreateNoWindow = True
+            objProcess.StartInfo.RedirectStandardOutput = True
+            objProcess.StartInfo.StandardOutputEncoding = System.Text.Encoding.GetEncoding(850)
             Try
-                psi.Start()
-                psi.PriorityClass = ProcessPriorityClass.BelowNormal
-                If psi.StandardOutput IsNot Nothing Then
+                objProcess.Start()
+                objProcess.PriorityClass = ProcessPriorityClass.BelowNormal
+                If objProcess.StandardOutput IsNot Nothing Then
                     Dim strLine As String = String.Empty
                     Dim Line As Object() = New Object(6) {}
-                    Dim dtStart As Object() = New Object(0) {}
-                    dtStart(0) = DateTime.Now
                     Dim n As Integer
                     Do
-                        strLine = psi.StandardOutput.ReadLine
+                        strLine = objProcess.StandardOutput.ReadLine
                         If strLine IsNot Nothing Then
                             n = n + 1
                             If n > 4 Then
@@ -112,10 +110,10 @@ Public Class clsFileList
                                                                        Line(3).split("""")(1),
                                                                        Line(1).split("""")(1))
                                             Try
-                                                Dim SzPos As Integer = InStrRev(objFile.Fullpath, ".")
-                                                Dim SzLen As Integer = Len(objFile.Fullpath)
-                                                If SzPos > 0 Then
-                                                    If SzLen - SzPos < 6 Then
+                                                Dim nPos As Integer = InStrRev(objFile.Fullpath, ".")
+                                                Dim nLen As Integer = Len(objFile.Fullpath)
+                                                If nPos > 0 Then
+                                                    If nLen - nPos < 6 Then
                                                         m_Files.Add(objFile, objFile.ProcId & "." & objFile.FileId)
                                                     Else
                                                         objFile = Nothing
@@ -134,12 +132,12 @@ Public Class clsFileList
                             End If
                         End If
                     Loop While strLine IsNot Nothing
-                    psi.WaitForExit()
+                    objProcess.WaitForExit()
                 End If
             Catch ex As Exception
             Finally
-                psi.StandardOutput.Dispose()
-                psi.Close()
+                objProcess.StandardOutput.Dispose()
+                objProcess.Close()
             End Try
         Catch ex As Exception
         End Try
