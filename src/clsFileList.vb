@@ -163,22 +163,22 @@ Public Class clsFileList
         Next
     End Sub
 
-    Public Function CompareAndUpdateList(ByRef List2 As clsFileList,
+    Public Function CompareAndUpdateList(ByRef PreviousList As clsFileList,
                                          ByVal Flags As Filter) As Collection
-        Dim List3 As New Collection
-        Dim ht1 As New Hashtable
-        Dim ht2 As New Hashtable
+        Dim LastChanges As New Collection
+        Dim htCurrent As New Hashtable
+        Dim htPrevious As New Hashtable
         Dim objFile As clsFile
         Dim show As Boolean
         For Each objFile In m_Files
-            ht1.Add(objFile.FileId & "." & objFile.ProcId, objFile)
+            htCurrent.Add(objFile.FileId & "." & objFile.ProcId, objFile)
         Next
-        For Each objFile In List2.m_Files
-            ht2.Add(objFile.FileId & "." & objFile.ProcId, objFile)
+        For Each objFile In PreviousList.m_Files
+            htPrevious.Add(objFile.FileId & "." & objFile.ProcId, objFile)
         Next
-        For Each entry As DictionaryEntry In ht1
+        For Each entry As DictionaryEntry In htCurrent
             Try
-                objFile = ht2(entry.Key)
+                objFile = htPrevious(entry.Key)
                 If Not objFile Is Nothing Then
                     entry.Value.OpenTime = objFile.OpenTime
                 Else
@@ -198,14 +198,14 @@ Public Class clsFileList
                         Case Filter.Server Or Filter.Office
                             If Not Microsoft.VisualBasic.Left(objFile.Fullpath, 2) = "C:" And m_FileExtensions.Contains("'" & objFile.Extension & "'") Then show = True
                     End Select
-                    If show Then List3.Add(objFile)
+                    If show Then LastChanges.Add(objFile)
                 End If
             Catch ex As Exception
             End Try
         Next
-        For Each entry As DictionaryEntry In ht2
+        For Each entry As DictionaryEntry In htPrevious
             Try
-                objFile = ht1(entry.Key)
+                objFile = htCurrent(entry.Key)
                 If objFile Is Nothing Then
                     objFile = entry.Value
                     objFile.Status = clsFile.FileStatus.Closed
@@ -232,13 +232,13 @@ Public Class clsFileList
                             End If
                         Catch ex As Exception
                         End Try
-                        List3.Add(entry.Value)
+                        LastChanges.Add(entry.Value)
                     End If
                 End If
             Catch ex As Exception
             End Try
         Next
-        Return List3
+        Return LastChanges
     End Function
 
 End Class
