@@ -181,7 +181,7 @@ Public Class dlgJournal
     Try
 
       Dim oFileList As New clsFileList
-      Dim aFileListCheck As New clsFileList("files.bin")
+      Dim oFileListCheck As New clsFileList("files.bin")
       Dim aLastChanges As Collection
 
       ' The timer is off for the whole pass so ticks cannot overlap it. It is turned back on at the
@@ -198,7 +198,7 @@ Public Class dlgJournal
         End
       End If
 
-      aLastChanges = oFileList.CompareAndUpdateList(aFileListCheck, clsFileList.Filter.All)
+      aLastChanges = oFileList.CompareAndUpdateList(oFileListCheck, clsFileList.Filter.All)
 
       ' Only entries whose status has the Opened bit create journal entries; closed files are
       ' just listed.
@@ -210,7 +210,7 @@ Public Class dlgJournal
       Next
 
       oFileList.FlagSave = True
-      aFileListCheck = Nothing
+      oFileListCheck = Nothing
       oFileList = Nothing
       GC.Collect()
 
