@@ -194,7 +194,7 @@ Public Class dlgJournal
 
       olApp = GetOutlookObject()
       If olApp Is Nothing Then
-        MsgBox("Cannot create Outlook.Application object. Service will be closed.", MsgBoxStyle.Critical, "PrinoLio")
+        MsgBox("Cannot create Outlook.Application object. Service will be closed.", MsgBoxStyle.Critical, c_Text)
         End
       End If
 
