@@ -442,8 +442,7 @@ Public Class dlgJournal
       ' end the With block
     End With
 
-    Dim oAttachment As Outlook.Attachment
-    oAttachment = oNewItem.Attachments.Add(thisMessage, Microsoft.Office.Interop.Outlook.OlAttachmentType.olOLE, Type.Missing, Type.Missing)
+    oNewItem.Attachments.Add(thisMessage, Microsoft.Office.Interop.Outlook.OlAttachmentType.olOLE, Type.Missing, Type.Missing)
 
     If Not oNewContact Is Nothing Then oNewItem.Links.Add(oNewContact)
 
