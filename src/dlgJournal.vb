@@ -330,19 +330,8 @@ Public Class dlgJournal
     If m_Inbox = False And m_Sent = False Then Exit Sub
 
     'Create an instance of the Outlook application.
-    Dim oMyOutlook As Outlook.Application = Nothing
+    Dim oMyOutlook As Outlook.Application = GetOutlookObject()
     Dim oMyItems As Object
-
-    ' Attaches to a running Outlook first and starts a new instance only if none is found.
-    Try
-
-      'connect to an Outlook application instance
-      oMyOutlook = System.Runtime.InteropServices.Marshal.GetActiveObject _
-                   ("Outlook.Application")
-
-    Catch ex As Exception
-      oMyOutlook = CreateObject("Outlook.Application", "localhost")
-    End Try
 
     Dim oFolder As Outlook.Folder
     oFolder = oMyOutlook.Session.GetDefaultFolder( _
